@@ -23,7 +23,7 @@ Public Class ManilaProfiler
     ''' Folder of the running assembly; every status image is loaded from here by file name, so the
     ''' PNG files must sit beside the program.
     ''' </summary>
-    Dim AppPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+    Dim AppPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
     Private WithEvents ItemLoud As New MichyPrima.ManilaDotNetSDK.ManilaPanelOnOffItem
     Private WithEvents ItemVibrate As New MichyPrima.ManilaDotNetSDK.ManilaPanelOnOffItem
     Private WithEvents ItemSilent As New MichyPrima.ManilaDotNetSDK.ManilaPanelOnOffItem
@@ -118,27 +118,27 @@ Public Class ManilaProfiler
                 ItemVibrate.CurrentStatus = 0 'On
                 ItemSilent.CurrentStatus = 1 'Off
                 ItemLoud.CurrentStatus = 1 'Off
-                ItemVibrate.Image = New Bitmap(AppPath + "\Function_Vibrate.png")
-                ItemLoud.Image = New Bitmap(AppPath + "\Function_Loud_Disable.png")
-                ItemSilent.Image = New Bitmap(AppPath + "\Function_Silent_Disable.png")
+                ItemVibrate.Image = New Bitmap(AppPath + "/Function_Vibrate.png")
+                ItemLoud.Image = New Bitmap(AppPath + "/Function_Loud_Disable.png")
+                ItemSilent.Image = New Bitmap(AppPath + "/Function_Silent_Disable.png")
 
             Case "Off"
 
                 ItemSilent.CurrentStatus = 0 'On
                 ItemVibrate.CurrentStatus = 1 'Off
                 ItemLoud.CurrentStatus = 1 'Off
-                ItemVibrate.Image = New Bitmap(AppPath + "\Function_Vibrate_Disable.png")
-                ItemLoud.Image = New Bitmap(AppPath + "\Function_Loud_Disable.png")
-                ItemSilent.Image = New Bitmap(AppPath + "\Function_Silent.png")
+                ItemVibrate.Image = New Bitmap(AppPath + "/Function_Vibrate_Disable.png")
+                ItemLoud.Image = New Bitmap(AppPath + "/Function_Loud_Disable.png")
+                ItemSilent.Image = New Bitmap(AppPath + "/Function_Silent.png")
 
             Case Else
 
                 ItemLoud.CurrentStatus = 0 'On
                 ItemVibrate.CurrentStatus = 1 'Off
                 ItemSilent.CurrentStatus = 1 'Off
-                ItemVibrate.Image = New Bitmap(AppPath + "\Function_Vibrate_Disable.png")
-                ItemLoud.Image = New Bitmap(AppPath + "\Function_Loud.png")
-                ItemSilent.Image = New Bitmap(AppPath + "\Function_Silent_Disable.png")
+                ItemVibrate.Image = New Bitmap(AppPath + "/Function_Vibrate_Disable.png")
+                ItemLoud.Image = New Bitmap(AppPath + "/Function_Loud.png")
+                ItemSilent.Image = New Bitmap(AppPath + "/Function_Silent_Disable.png")
         End Select
 
         ' ===============================================
@@ -148,40 +148,40 @@ Public Class ManilaProfiler
         WifiState = New WirelessManager
         If WifiState.WiFi.RadioState = WirelessState.On Then
             ItemWifi.CurrentStatus = 0 'On
-            ItemWifi.Image = New Bitmap(AppPath + "\Function_Wlan.png")
+            ItemWifi.Image = New Bitmap(AppPath + "/Function_Wlan.png")
         Else
             ItemWifi.CurrentStatus = 1 'Off
-            ItemWifi.Image = New Bitmap(AppPath + "\Function_WLan_Disable.png")
+            ItemWifi.Image = New Bitmap(AppPath + "/Function_WLan_Disable.png")
         End If
 
         Dim BlueToothState As WirelessManager
         BlueToothState = New WirelessManager
         If BlueToothState.Bluetooth.RadioState = WirelessState.On Then
             ItemBluetooth.CurrentStatus = 0 'On
-            ItemBluetooth.Image = New Bitmap(AppPath + "\Function_Bluetooth.png")
+            ItemBluetooth.Image = New Bitmap(AppPath + "/Function_Bluetooth.png")
         Else
             ItemBluetooth.CurrentStatus = 1 'Off
-            ItemBluetooth.Image = New Bitmap(AppPath + "\Function_Bluetooth_Disable.png")
+            ItemBluetooth.Image = New Bitmap(AppPath + "/Function_Bluetooth_Disable.png")
         End If
 
         Dim PhoneState As WirelessManager
         PhoneState = New WirelessManager
         If PhoneState.Phone.RadioState = WirelessState.On Then
             ItemPhone.CurrentStatus = 0 'On
-            ItemPhone.Image = New Bitmap(AppPath + "\Function_Phone.png")
+            ItemPhone.Image = New Bitmap(AppPath + "/Function_Phone.png")
         Else
             ItemPhone.CurrentStatus = 1 'Off
-            ItemPhone.Image = New Bitmap(AppPath + "\Function_Phone_Disable.png")
+            ItemPhone.Image = New Bitmap(AppPath + "/Function_Phone_Disable.png")
         End If
 
         ' Flight mode shows as on only when Wi-Fi, Bluetooth and the phone radio are all off; any
         ' one radio on shows it as off.
         If WifiState.WiFi.RadioState = WirelessState.Off And BlueToothState.Bluetooth.RadioState = WirelessState.Off And PhoneState.Phone.RadioState = WirelessState.Off Then
             ItemFlight.CurrentStatus = 0 'On
-            ItemFlight.Image = New Bitmap(AppPath + "\Function_FlightMode.png")
+            ItemFlight.Image = New Bitmap(AppPath + "/Function_FlightMode.png")
         Else
             ItemFlight.CurrentStatus = 1 'Off
-            ItemFlight.Image = New Bitmap(AppPath + "\Function_Flightmode_Disable.png")
+            ItemFlight.Image = New Bitmap(AppPath + "/Function_Flightmode_Disable.png")
         End If
 
     End Sub

@@ -1,0 +1,44 @@
+Imports System.IO
+Imports System.Reflection
+Imports MichyPrima.ManilaDotNetSDK
+Imports Xunit
+
+Public Class ProfilerTests
+    Private ReadOnly StateFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceState.txt")
+
+    ''' <summary>Writes the device's state, then opens the form as the program does and returns it loaded.</summary>
+    Private Function Start(ByVal ParamArray state() As String) As ManilaProfiler
+        File.WriteAllLines(StateFile, state)
+        Dim form As New ManilaProfiler()
+        form.Show()
+        Return form
+    End Function
+
+    Private Function Row(ByVal form As ManilaProfiler, ByVal name As String) As ManilaPanelOnOffItem
+        Return form.GetType().GetField("_Item" & name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
+    End Function
+
+    ''' <summary>The rows' statuses as the form shows them.</summary>
+    Private Function Shown(ByVal form As ManilaProfiler, ByVal ParamArray names() As String) As String()
+        Return names.Select(Function(name) If(Row(form, name).CurrentStatus = 0, "On", "Off")).ToArray()
+    End Function
+
+    <Theory>
+    <InlineData("Vibrate", "Off", "On", "Off")>
+    <InlineData("Off", "Off", "Off", "On")>
+    <InlineData("Normal", "On", "Off", "Off")>
+    Public Sub StartShowsTheProfile(ByVal profile As String, ByVal loud As String, ByVal vibrate As String, ByVal silent As String)
+        Using form As ManilaProfiler = Start("Profile=" & profile)
+            Assert.Equal({loud, vibrate, silent}, Shown(form, "Loud", "Vibrate", "Silent"))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("On", "Off", "Off", "Off")>
+    <InlineData("Off", "Off", "Off", "On")>
+    Public Sub StartShowsTheRadiosAndFlightmode(ByVal wifi As String, ByVal bluetooth As String, ByVal phone As String, ByVal flight As String)
+        Using form As ManilaProfiler = Start("WiFi=" & wifi, "Bluetooth=" & bluetooth, "Phone=" & phone)
+            Assert.Equal({wifi, bluetooth, phone, flight}, Shown(form, "Wifi", "Bluetooth", "Phone", "Flight"))
+        End Using
+    End Sub
+End Class
