@@ -1,4 +1,5 @@
 Imports System
+Imports System.Runtime.InteropServices
 Module SetVibrate
     Const NLED_COUNT_INFO_ID As Integer = 0
     Const NLED_SETTINGS_INFO_ID As Integer = 2
@@ -12,6 +13,7 @@ Module SetVibrate
         [BLINK] = &H2
     End Enum
 
+    <StructLayout(LayoutKind.Sequential)>
     Public Class NotifyLedSettingsInfo
         Public LedNum As UInt32
         Public OffOnBlink As UInt32
@@ -22,6 +24,7 @@ Module SetVibrate
         Public MetaCycleOff As Int32
     End Class
 
+    <StructLayout(LayoutKind.Sequential)>
     Public Class NotifyLedCountInfo
         Public cLeds As Int32
     End Class

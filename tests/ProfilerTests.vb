@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports InTheHand.WindowsMobile
 Imports MichyPrima.ManilaDotNetSDK
 Imports Xunit
 
@@ -17,6 +18,12 @@ Public Class ProfilerTests
     Private Function Row(ByVal form As ManilaProfiler, ByVal name As String) As ManilaPanelOnOffItem
         Return form.GetType().GetField("_Item" & name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
     End Function
+
+    ''' <summary>A press and release on the row, as the list hands them on.</summary>
+    Private Sub Tap(ByVal form As ManilaProfiler, ByVal name As String)
+        Row(form, name).OnMouseDown(0, 0, False)
+        Row(form, name).OnMouseUp(0, 0, True)
+    End Sub
 
     ''' <summary>The rows' statuses as the form shows them.</summary>
     Private Function Shown(ByVal form As ManilaProfiler, ByVal ParamArray names() As String) As String()
@@ -40,5 +47,33 @@ Public Class ProfilerTests
         Using form As ManilaProfiler = Start("WiFi=" & wifi, "Bluetooth=" & bluetooth, "Phone=" & phone)
             Assert.Equal({wifi, bluetooth, phone, flight}, Shown(form, "Wifi", "Bluetooth", "Phone", "Flight"))
         End Using
+    End Sub
+
+    <Theory>
+    <InlineData("Loud", "On")>
+    <InlineData("Vibrate", "Vibrate")>
+    <InlineData("Silent", "Off")>
+    Public Sub TapOnAProfileSetsItAndCloses(ByVal name As String, ByVal profile As String)
+        Using form As ManilaProfiler = Start("Profile=Unknown")
+            Tap(form, name)
+            Assert.Equal(profile, MobileDevice.CurrentProfile)
+            Assert.False(form.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoadLeavesTheDeviceAsItWas()
+        Using form As ManilaProfiler = Start("Profile=Vibrate", "WiFi=On")
+            Assert.Equal({"Profile=Vibrate", "WiFi=On"}, File.ReadAllLines(StateFile))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("1")>
+    <InlineData("0")>
+    Public Sub PulseSucceedsWhateverTheLedCount(ByVal count As String)
+        Environment.SetEnvironmentVariable("NLED_COUNT", count)
+        Assert.True(SetVibrate.k(SetVibrate.NotifyLedStatus.ON))
+        Environment.SetEnvironmentVariable("NLED_COUNT", Nothing)
     End Sub
 End Class
