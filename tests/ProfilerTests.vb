@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports InTheHand.WindowsMobile
+Imports InTheHand.WindowsMobile.Net
 Imports MichyPrima.ManilaDotNetSDK
 Imports Xunit
 
@@ -57,6 +58,20 @@ Public Class ProfilerTests
         Using form As ManilaProfiler = Start("Profile=Unknown")
             Tap(form, name)
             Assert.Equal(profile, MobileDevice.CurrentProfile)
+            Assert.False(form.Visible)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("Wifi", "Off", "Off", "Off")>
+    <InlineData("Bluetooth", "On", "On", "Off")>
+    <InlineData("Phone", "On", "Off", "On")>
+    <InlineData("Flight", "Off", "On", "On")>
+    Public Sub TapOnARadioFlipsItAndCloses(ByVal name As String, ByVal wifi As String, ByVal bluetooth As String, ByVal phone As String)
+        Using form As ManilaProfiler = Start("WiFi=On", "Bluetooth=Off", "Phone=Off")
+            Tap(form, name)
+            Dim radios As New WirelessManager()
+            Assert.Equal({wifi, bluetooth, phone}, {radios.WiFi.RadioState.ToString(), radios.Bluetooth.RadioState.ToString(), radios.Phone.RadioState.ToString()})
             Assert.False(form.Visible)
         End Using
     End Sub
