@@ -5,6 +5,9 @@ Imports InTheHand.WindowsMobile.Net
 Imports MichyPrima.ManilaDotNetSDK
 Imports Xunit
 
+' The tests make Windows Forms controls, so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class ProfilerTests
     Private ReadOnly StateFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DeviceState.txt")
 
