@@ -27,10 +27,6 @@ Namespace MichyPrima.ManilaDotNetSDK
         Private Scrolls, Moved As Boolean
         Private Offset As Integer
 
-        Public Sub New()
-            DoubleBuffered = True
-        End Sub
-
         Public Sub AddItem(ByVal item As IKListItem)
             item.Parent = Me
             Items.Add(item)
@@ -180,7 +176,6 @@ Namespace MichyPrima.ManilaDotNetSDK
             g.DrawString(MainText, New Font("Tahoma", 10, FontStyle.Bold), Brushes.Black, 34, bounds.Y + 3)
             g.DrawString(SecondaryText, New Font("Tahoma", 8), Brushes.Gray, 34, bounds.Y + 21)
             g.DrawString(If(_status = 0, "On", "Off"), New Font("Tahoma", 10), Brushes.Black, bounds.Right - 36, bounds.Y + 11)
-            g.DrawLine(Pens.LightGray, 0, bounds.Bottom - 1, bounds.Right, bounds.Bottom - 1)
         End Sub
 
         Public Overrides Sub OnMouseUp(ByVal X As Integer, ByVal Y As Integer, ByVal IsSamePoint As Boolean)
