@@ -23,9 +23,8 @@ Public Class ProfilerTests
         Return form.GetType().GetField("_Item" & name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
     End Function
 
-    ''' <summary>A press and release on the row, as the list hands them on.</summary>
+    ''' <summary>A release on the row where it was pressed, as the list hands it on.</summary>
     Private Sub Tap(ByVal form As ManilaProfiler, ByVal name As String)
-        Row(form, name).OnMouseDown(0, 0, False)
         Row(form, name).OnMouseUp(0, 0, True)
     End Sub
 
