@@ -49,9 +49,10 @@ Public Class ASampleListItem
         ' This centres the text vertically inside the row. For Y=80, Height=40 and a text height
         ' of 20, y = 80 + 20 - 10 = 90.
         Dim y As Single = bounds.Y + bounds.Height / 2.0F - sh.Height / 2.0F
-        g.DrawString(s, f, New SolidBrush(Color.White), x, y)
+        g.DrawString(s, f, Brushes.White, x, y)
+        f.Dispose()
         ' A line along the top edge of each row separates it from the row above.
-        g.DrawLine(New Pen(Color.White), 0, bounds.Y, bounds.Width, bounds.Y)
+        g.DrawLine(Pens.White, 0, bounds.Y, bounds.Width, bounds.Y)
     End Sub
 
     Private _text As String

@@ -250,15 +250,15 @@ Public Class ManilaProfiler
     End Sub
 
     ''' <summary>
-    ''' Each radio is flipped from its own live state, and ItemFlight's status is not read. For
-    ''' example, with Wi-Fi on and the phone and Bluetooth off, all three flip: Wi-Fi goes off and
-    ''' the other two come on.
+    ''' Every radio follows ItemFlight's new status: flight mode on turns all three off, and off
+    ''' turns all three on. For example, with Wi-Fi on and the phone and Bluetooth off, all three
+    ''' end up off.
     ''' </summary>
     Sub ItemFlight_changed(ByVal sender As Object) Handles ItemFlight.StatusChanged
         If Checked = True Then
             Dim BluetoothRadioState As WirelessManager
             BluetoothRadioState = New WirelessManager
-            If BluetoothRadioState.Bluetooth.RadioState = WirelessState.On Then
+            If ItemFlight.CurrentStatus = 0 Then
                 BluetoothRadioState.Bluetooth.RadioState = WirelessState.Off
             Else
                 BluetoothRadioState.Bluetooth.RadioState = WirelessState.On
@@ -266,7 +266,7 @@ Public Class ManilaProfiler
 
             Dim WifiRadioState As WirelessManager
             WifiRadioState = New WirelessManager
-            If WifiRadioState.WiFi.RadioState = WirelessState.On Then
+            If ItemFlight.CurrentStatus = 0 Then
                 WifiRadioState.WiFi.RadioState = WirelessState.Off
             Else
                 WifiRadioState.WiFi.RadioState = WirelessState.On
@@ -274,7 +274,7 @@ Public Class ManilaProfiler
 
             Dim PhoneRadioState As WirelessManager
             PhoneRadioState = New WirelessManager
-            If PhoneRadioState.Phone.RadioState = WirelessState.On Then
+            If ItemFlight.CurrentStatus = 0 Then
                 PhoneRadioState.Phone.RadioState = WirelessState.Off
             Else
                 PhoneRadioState.Phone.RadioState = WirelessState.On
