@@ -131,6 +131,7 @@ Namespace MichyPrima.ManilaDotNetSDK
         Inherits ManilaPanelItem
 
         Public Property Text() As String
+        Private Shared ReadOnly TitleFont As New Font("Tahoma", 8, FontStyle.Bold)
 
         Public Sub New()
             Height = 20
@@ -138,7 +139,7 @@ Namespace MichyPrima.ManilaDotNetSDK
 
         Public Overrides Sub Render(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal param1 As Boolean)
             g.FillRectangle(Brushes.DimGray, bounds)
-            g.DrawString(Text, New Font("Tahoma", 8, FontStyle.Bold), Brushes.White, 4, bounds.Y + 3)
+            g.DrawString(Text, TitleFont, Brushes.White, 4, bounds.Y + 3)
         End Sub
     End Class
 
@@ -155,6 +156,7 @@ Namespace MichyPrima.ManilaDotNetSDK
         Public Property SecondaryText() As String
         Public Property Image() As Image
         Private _status As Integer
+        Private Shared ReadOnly MainFont As New Font("Tahoma", 10, FontStyle.Bold), SecondaryFont As New Font("Tahoma", 8), StatusFont As New Font("Tahoma", 10)
 
         Public Sub New()
             Height = 40
@@ -173,9 +175,9 @@ Namespace MichyPrima.ManilaDotNetSDK
 
         Public Overrides Sub Render(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal param1 As Boolean)
             If Image IsNot Nothing Then g.DrawImage(Image, 4, bounds.Y + 7, 25, 25)
-            g.DrawString(MainText, New Font("Tahoma", 10, FontStyle.Bold), Brushes.Black, 34, bounds.Y + 3)
-            g.DrawString(SecondaryText, New Font("Tahoma", 8), Brushes.Gray, 34, bounds.Y + 21)
-            g.DrawString(If(_status = 0, "On", "Off"), New Font("Tahoma", 10), Brushes.Black, bounds.Right - 36, bounds.Y + 11)
+            g.DrawString(MainText, MainFont, Brushes.Black, 34, bounds.Y + 3)
+            g.DrawString(SecondaryText, SecondaryFont, Brushes.Gray, 34, bounds.Y + 21)
+            g.DrawString(If(_status = 0, "On", "Off"), StatusFont, Brushes.Black, bounds.Right - 36, bounds.Y + 11)
         End Sub
 
         Public Overrides Sub OnMouseUp(ByVal X As Integer, ByVal Y As Integer, ByVal IsSamePoint As Boolean)

@@ -69,7 +69,7 @@ Public Class ProfilerTests
     <InlineData("Bluetooth", "On", "On", "Off")>
     <InlineData("Phone", "On", "Off", "On")>
     <InlineData("Flight", "Off", "Off", "Off")>
-    Public Sub TapOnARadioFlipsItAndCloses(ByVal name As String, ByVal wifi As String, ByVal bluetooth As String, ByVal phone As String)
+    Public Sub TapOnARadioSwitchesItAndCloses(ByVal name As String, ByVal wifi As String, ByVal bluetooth As String, ByVal phone As String)
         Using form As ManilaProfiler = Start("WiFi=On", "Bluetooth=Off", "Phone=Off")
             Tap(form, name)
             Dim radios As New WirelessManager()
