@@ -215,10 +215,10 @@ Public Class ManilaProfiler
     Sub ItemVibrate_changed(ByVal sender As Object) Handles ItemVibrate.StatusChanged
         If Checked = True Then
             MobileDevice.SetProfile("Vibrate")
-            SetVibrate.k(SetVibrate.NotifyLedStatus.ON)
+            SetVibrate.SetAllLeds(SetVibrate.NotifyLedStatus.ON)
             ' Waits 200 ms between the two calls.
             System.Threading.Thread.Sleep(200)
-            SetVibrate.k(SetVibrate.NotifyLedStatus.OFF)
+            SetVibrate.SetAllLeds(SetVibrate.NotifyLedStatus.OFF)
 
             Application.Exit()
         End If

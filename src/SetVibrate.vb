@@ -32,12 +32,11 @@ Module SetVibrate
     ''' Applies stat to every notification LED the device reports. It returns False only when the
     ''' LED count query fails.
     ''' </summary>
-    Public Function k(ByVal stat As NotifyLedStatus) As Boolean
+    Public Function SetAllLeds(ByVal stat As NotifyLedStatus) As Boolean
         Dim canvibrate As Boolean
         Dim c As NotifyLedCountInfo = New NotifyLedCountInfo()
 
         If NLedGetDeviceInfo(NLED_COUNT_INFO_ID, c) Then
-            Dim max As Int32 = c.cLeds
             Dim v As NotifyLedSettingsInfo = New NotifyLedSettingsInfo()
 
             ' Only the state is set. The cycle and on/off timing fields stay at zero.
@@ -45,7 +44,7 @@ Module SetVibrate
 
             Dim i As Integer
             ' With a count of zero, nothing is set but True is still returned.
-            For i = 0 To max - 1
+            For i = 0 To c.cLeds - 1
                 v.LedNum = CUInt(i)
                 ' The result of each set call is not checked.
                 NLedSetDevice(NLED_SETTINGS_INFO_ID, v)

@@ -90,7 +90,7 @@ Public Class ProfilerTests
     <InlineData("0")>
     Public Sub PulseSucceedsWhateverTheLedCount(ByVal count As String)
         Environment.SetEnvironmentVariable("NLED_COUNT", count)
-        Assert.True(SetVibrate.k(SetVibrate.NotifyLedStatus.ON))
+        Assert.True(SetVibrate.SetAllLeds(SetVibrate.NotifyLedStatus.ON))
         Environment.SetEnvironmentVariable("NLED_COUNT", Nothing)
     End Sub
 End Class
