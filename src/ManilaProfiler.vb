@@ -32,13 +32,13 @@ Public Class ManilaProfiler
     Private WithEvents ItemWifi As New MichyPrima.ManilaDotNetSDK.ManilaPanelOnOffItem
     Private WithEvents ItemBluetooth As New MichyPrima.ManilaDotNetSDK.ManilaPanelOnOffItem
     ''' <summary>
-    ''' Stays False until Form1_Load has set every item's starting status, so any StatusChanged
+    ''' Stays False until ManilaProfiler_Load has set every item's starting status, so any StatusChanged
     ''' raised by those assignments is ignored instead of changing the profile or a radio and then
     ''' exiting.
     ''' </summary>
     Dim Checked As Boolean
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ManilaProfiler_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ManilaHeader1.Text = "Manila Profiler"
         ManilaHeader1.FontStyle = FontStyle.Bold
 
@@ -204,7 +204,7 @@ Public Class ManilaProfiler
     ''' A tap only flips CurrentStatus between 0 (On) and 1 (Off); the real change happens in the
     ''' matching StatusChanged handler.
     ''' </summary>
-    Sub Itemloud_click(ByVal sender As Object) Handles ItemLoud.OnClick
+    Sub ItemLoud_click(ByVal sender As Object) Handles ItemLoud.OnClick
         If ItemLoud.CurrentStatus = 0 Then
             ItemLoud.CurrentStatus = 1
         Else
