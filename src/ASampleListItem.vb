@@ -37,11 +37,11 @@ Public Class ASampleListItem
         End Set
     End Property
 
-    Private Const myStr As String = "Item {0}"
+    Private Const LabelFormat As String = "Item {0}"
 
     Public Sub Render(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal param1 As Boolean) Implements MichyPrima.ManilaDotNetSDK.KListControl.IKListItem.Render
         ' The label comes from YIndex, not from Text, so row 3 shows "Item 3".
-        Dim s As String = String.Format(myStr, YIndex)
+        Dim s As String = String.Format(LabelFormat, YIndex)
         Dim f As New Font("Tahoma", 15, FontStyle.Regular)
         Dim sh As SizeF = g.MeasureString(s, f)
 
